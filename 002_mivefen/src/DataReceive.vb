@@ -232,7 +232,7 @@ Module DataReceive
                             ' sign is then removed, so only the colour shows the negative.
                             If DisplayData.StartsWith("-") Or FrmCar.TextBox6.Text = "0" Then
                                 FrmCar.TextBox5.ForeColor = Color.Red
-                                FrmCar.Label8.ForeColor = Color.Blue
+                                FrmCar.Label5.ForeColor = Color.Blue
                                 If DisplayData.StartsWith("-") Then
                                     DisplayData = DisplayData.Substring(1)
                                     If DisplayData.StartsWith(".") Then
@@ -243,7 +243,7 @@ Module DataReceive
 
                             Else
                                 FrmCar.TextBox5.ForeColor = Color.Black
-                                FrmCar.Label8.ForeColor = Color.Black
+                                FrmCar.Label5.ForeColor = Color.Black
                             End If
                             FrmCar.TextBox5.Text = DisplayData       'Arm
 
@@ -267,7 +267,7 @@ Module DataReceive
                             If frameByte(23) > 127 Or Pathhole = "15" Then
                                 If Pathhole <> "15" Then
                                     FrmCar.TextBox1.ForeColor = Color.Red
-                                    FrmCar.Label11.ForeColor = Color.Red
+                                    FrmCar.Label1.ForeColor = Color.Red
                                     If Pathhole = "0" Then
                                         FrmCar.TextBox1.BackColor = Color.LightGray
                                     ElseIf Pathhole = "10" Then
@@ -294,7 +294,7 @@ Module DataReceive
                                 ' Index 0-9 turns one field LightGray and index 10-14 turns one
                                 ' field Pink; every other field stays LightYellow.
                                 FrmCar.TextBox1.ForeColor = Color.Black
-                                FrmCar.Label11.ForeColor = Color.Black
+                                FrmCar.Label1.ForeColor = Color.Black
                                 If Pathhole = "0" Then
                                     FrmCar.TextBox1.BackColor = Color.LightGray
                                 ElseIf Pathhole = "10" Then

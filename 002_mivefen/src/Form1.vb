@@ -80,7 +80,7 @@ Public Class Form1
 
     Private Sub GetRunPara()
         '取得数据显示设置
-        Dim filepath As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase)
+        Dim filepath As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location)
         Dim File As String = System.IO.Path.Combine(filepath, ParaFileName)
         Dim Sr As System.IO.StreamReader
         Dim str As String
@@ -284,6 +284,10 @@ Public Class Form1
         regkey.Close()
         reg.Close()
 
+    End Sub
+
+    Public Shared Sub Main()
+        Application.Run(My.Forms.Form1)
     End Sub
 
 End Class

@@ -13,7 +13,7 @@ Private Shared Function FindWindow(ByVal lpClassName As String, ByVal lpWindowNa
     <Runtime.InteropServices.DllImport("coredll.dll")> _
     Friend Shared Function ShowWindow(ByVal hwnd As Integer, ByVal nCmdShow As Integer) As Integer
     End Function
-    Private Sub Form2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Click
+    Private Sub Form2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Click, Label1.Click
         Form1.Show()
         Me.Hide()
         Dim HPDA As Integer

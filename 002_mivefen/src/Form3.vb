@@ -9,7 +9,7 @@ Public Class Form3
         Dim mypath As String
         Dim fsw As StreamWriter
         Dim strPara As String
-        mypath = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase)
+        mypath = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location)
         strPara = Path.Combine(mypath, Form1.ParaFileName)
         ' CreateText replaces the whole file, so every key must be written here. The error trap
         ' starts after this call.
@@ -113,7 +113,7 @@ Public Class Form3
         Dim fsw As StreamReader
         Dim strPara As String
         Dim str As String
-        mypath = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.GetName.CodeBase)
+        mypath = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location)
         strPara = Path.Combine(mypath, Form1.ParaFileName)
 
         ' With Resume Next, any failure, including a missing file, skips statement by statement;

@@ -1,0 +1,3 @@
+Public Class frmCar
+
+End Class
