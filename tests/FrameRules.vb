@@ -8,13 +8,13 @@ Friend Module FrameRules
 
     ''' <summary>
     ''' Payload bytes 2 to 24: fault code 1A2B, 13.94 V, 90 degrees, the given revolutions, advance
-    ''' -5, pulse 5, the given instant consumption and speed, 1234.5 km, 12.34 and 6.66, then the
-    ''' hour and minute bytes.
+    ''' -5, pulse 5, the given instant consumption and speed, 1234.5 km, the given total fuel
+    ''' (12.34), 6.66, then the hour and minute bytes.
     ''' </summary>
     Friend Function Payload(ByVal rpm As Integer, Optional ByVal instant As String = "02 58", Optional ByVal speed As String = "3C",
-                            Optional ByVal hour As String = "0A", Optional ByVal minute As String = "05") As String
+                            Optional ByVal hour As String = "0A", Optional ByVal minute As String = "05", Optional ByVal total As String = "04 D2") As String
         Return "1A 2B 36 74 03 84 " & (rpm \ 256).ToString("X2") & " " & (rpm Mod 256).ToString("X2") & " FE 0C 01 F4 " &
-            instant & " " & speed & " 30 39 04 D2 02 9A " & hour & " " & minute
+            instant & " " & speed & " 30 39 " & total & " 02 9A " & hour & " " & minute
     End Function
 
     Friend Function Frame(ByVal payload As String, Optional ByVal checksumError As Integer = 0, Optional ByVal trailer As String = "FF FD") As String
@@ -58,7 +58,6 @@ Friend Module FrameRules
             Assert.Equal("3000", Text(program, display, "TextBox2"))
             line.Send("FF " & Frame(Payload(5000)))
             WaitFor(Function() Text(program, display, "TextBox2") = "5000", "FF FF FE")
-            program.Quit()
         End Using
     End Sub
 
@@ -89,7 +88,6 @@ Friend Module FrameRules
             Assert.Equal("1", Text(program, display, "TextBox5"))
             Assert.Equal(Color.Red, program.Ui(Function() display().Controls("TextBox5").ForeColor))
             Assert.Equal(Color.Blue, program.Ui(Function() display().Controls("Label5").ForeColor))
-            program.Quit()
         End Using
     End Sub
 

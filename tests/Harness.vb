@@ -1,17 +1,19 @@
 Imports System.Threading
 
 ''' <summary>
-''' Runs each test in a new application domain, so that the program starts there as a user starts
+''' Runs each test in new application domains, so that the program starts in each as a user starts
 ''' it, with new module fields and default forms, and leaves the registry key as it found it.
 ''' </summary>
 Friend Module Harness
 
     Friend Const RegistryKeyName As String = "software\torneria"
 
-    Friend Sub Fresh(ByVal body As CrossAppDomainDelegate)
+    Friend Sub Fresh(ByVal ParamArray starts() As CrossAppDomainDelegate)
         Dim saved As Object = InDomain(AddressOf ReadKey, Nothing)
         Try
-            InDomain(body, Nothing)
+            For Each body As CrossAppDomainDelegate In starts
+                InDomain(body, Nothing)
+            Next
         Finally
             InDomain(AddressOf WriteKey, saved)
         End Try
@@ -19,10 +21,13 @@ Friend Module Harness
 
     Private Function InDomain(ByVal body As CrossAppDomainDelegate, ByVal data As Object) As Object
         Dim domain As AppDomain = AppDomain.CreateDomain("program", Nothing, AppDomain.CurrentDomain.SetupInformation)
+        domain.SetData("body", body)
+        domain.SetData("data", data)
+        Dim worker As New Thread(Sub() domain.DoCallBack(AddressOf RunBody)) With {.IsBackground = True}
+        worker.Start()
+        ' A program that hangs keeps its domain from unloading: it is left behind.
+        If Not worker.Join(60000) Then Throw New TimeoutException("The test did not end within a minute")
         Try
-            domain.SetData("body", body)
-            domain.SetData("data", data)
-            domain.DoCallBack(AddressOf RunBody)
             Dim failure As String = CStr(domain.GetData("failure"))
             If failure IsNot Nothing Then Throw New Xunit.Sdk.XunitException(failure)
             Return domain.GetData("data")
@@ -36,6 +41,8 @@ Friend Module Harness
             CType(AppDomain.CurrentDomain.GetData("body"), CrossAppDomainDelegate)()
         Catch ex As Exception
             AppDomain.CurrentDomain.SetData("failure", ex.ToString())
+        Finally
+            Running.QuitAll()
         End Try
     End Sub
 
@@ -99,12 +106,15 @@ End Module
 Friend Class Running
 
     Public ReadOnly Main As Form
+    Private ReadOnly messageLoop As Thread
+    Private Shared ReadOnly started As New List(Of Running)
 
     Public Sub New(ByVal start As ThreadStart)
-        Dim messageLoop As New Thread(start) With {.IsBackground = True}
+        messageLoop = New Thread(start) With {.IsBackground = True}
+        started.Add(Me)
         messageLoop.SetApartmentState(ApartmentState.STA)
         messageLoop.Start()
-        Main = WaitFor(Function() If(Application.OpenForms.Count > 0 AndAlso Application.OpenForms(0).Visible, Application.OpenForms(0), Nothing))
+        Main = WaitFor(Function() If(Application.OpenForms.Count > 0 AndAlso Application.OpenForms(0).Visible AndAlso Application.OpenForms(0).IsHandleCreated, Application.OpenForms(0), Nothing))
         Ui(Function() True)
     End Sub
 
@@ -146,10 +156,15 @@ Friend Class Running
     End Function
 
     ''' <summary>
-    ''' Ends the program's message loop.
+    ''' Ends the message loops of the programs started in this domain, with any window still open.
     ''' </summary>
-    Public Sub Quit()
-        Ui(Sub() Application.ExitThread())
+    Public Shared Sub QuitAll()
+        For Each program As Running In started
+            If program.Main IsNot Nothing AndAlso Not program.Main.IsDisposed Then
+                program.Main.BeginInvoke(New Action(AddressOf Application.ExitThread))
+            End If
+            program.messageLoop.Join(5000)
+        Next
     End Sub
 
 End Class

@@ -16,7 +16,6 @@ Public Class VBGPSTestTests
                   Dim gps As VBGPSTest.frmGPS = CType(program.Main, VBGPSTest.frmGPS)
                   Assert.Equal("寻找行车显示器", program.Ui(Function() gps.Text))
                   Assert.Equal({"Button1", "staSerial"}, program.Ui(Function() gps.Controls.Cast(Of Control).Where(Function(c) c.Visible).Select(Function(c) c.Name).OrderBy(Function(n) n).ToArray()))
-                  program.Quit()
               End Sub)
     End Sub
 
@@ -30,7 +29,6 @@ Public Class VBGPSTestTests
                   Dim car As Form = program.Shown(GetType(VBGPSTest.frmCar))
                   Assert.Equal(New Point(60, 40), program.Ui(Function() car.Location))
                   Assert.False(program.Ui(Function() gps.Visible))
-                  program.Quit()
               End Sub)
     End Sub
 
@@ -44,7 +42,6 @@ Public Class VBGPSTestTests
                       Assert.False(program.Ui(Function() gps.Timer1.Enabled))
                       Assert.Equal({"90", "3000", "-5", "5", "6", "60", "1234.5", "12.34", "6.66", "10:05", "1A2B", "13.94"},
                                    program.Ui(Function() Enumerable.Range(1, 12).Select(Function(k) FrmCar().Controls("TextBox" & k).Text).ToArray()))
-                      program.Quit()
                   End Using
               End Sub)
     End Sub

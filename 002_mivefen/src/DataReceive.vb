@@ -510,7 +510,7 @@ Module DataReceive
             ' On the first call the baseline is the value in FrmCar.LastTotalRuel if it is
             ' numeric, otherwise the current reading, in which case nothing is subtracted yet.
             If IsFirst Then
-                If IsNumeric(FrmCar.LastTotalRuel.Trim) Then
+                If IsNumeric(FrmCar.LastTotalRuel) Then
                     LastTotalRuel = FrmCar.LastTotalRuel
                 Else
                     LastTotalRuel = FrmCar.TextBox8.Text
