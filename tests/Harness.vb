@@ -109,13 +109,21 @@ Friend Class Running
     Private ReadOnly messageLoop As Thread
     Private Shared ReadOnly started As New List(Of Running)
 
+    ''' <summary>
+    ''' Starts the program and waits until its message loop is idle with its main window shown:
+    ''' then the window's Load has run.
+    ''' </summary>
     Public Sub New(ByVal start As ThreadStart)
-        messageLoop = New Thread(start) With {.IsBackground = True}
+        Dim loaded As New ManualResetEvent(False)
+        messageLoop = New Thread(Sub()
+                                     AddHandler Application.Idle, Sub() If Application.OpenForms.Count > 0 AndAlso Application.OpenForms(0).Visible Then loaded.Set()
+                                     start()
+                                 End Sub) With {.IsBackground = True}
         started.Add(Me)
         messageLoop.SetApartmentState(ApartmentState.STA)
         messageLoop.Start()
-        Main = WaitFor(Function() If(Application.OpenForms.Count > 0 AndAlso Application.OpenForms(0).Visible AndAlso Application.OpenForms(0).IsHandleCreated, Application.OpenForms(0), Nothing))
-        Ui(Function() True)
+        WaitFor(Function() loaded.WaitOne(0))
+        Main = Application.OpenForms(0)
     End Sub
 
     ''' <summary>
@@ -137,6 +145,14 @@ Friend Class Running
     End Sub
 
     ''' <summary>
+    ''' Clicks a button that opens a modal window, and waits for the window of this type.
+    ''' </summary>
+    Public Function Open(ByVal button As Func(Of Button), ByVal type As Type) As Form
+        ClickLater(button)
+        Return Shown(type)
+    End Function
+
+    ''' <summary>
     ''' Waits for the open form of this type, shown.
     ''' </summary>
     Public Function Shown(ByVal type As Type) As Form
@@ -156,15 +172,26 @@ Friend Class Running
     End Function
 
     ''' <summary>
-    ''' Ends the message loops of the programs started in this domain, with any window still open.
+    ''' Ends the message loops of the programs started in this domain, with any dialog still open. A
+    ''' quit that lands in a dialog's own loop as it closes is lost there, so it is asked again.
     ''' </summary>
     Public Shared Sub QuitAll()
-        For Each program As Running In started
-            If program.Main IsNot Nothing AndAlso Not program.Main.IsDisposed Then
-                program.Main.BeginInvoke(New Action(AddressOf Application.ExitThread))
-            End If
-            program.messageLoop.Join(5000)
+        For Each program As Running In started.Where(Function(p) p.Main IsNot Nothing AndAlso Not p.Main.IsDisposed)
+            For attempt As Integer = 1 To 25
+                Try
+                    program.Main.BeginInvoke(New Action(AddressOf program.Quit))
+                Catch ended As InvalidOperationException
+                End Try
+                If program.messageLoop.Join(200) Then Exit For
+            Next
         Next
+    End Sub
+
+    Private Sub Quit()
+        For Each dialog As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Visible AndAlso f IsNot Main).ToArray()
+            dialog.Close()
+        Next
+        If Not Main.IsDisposed Then Main.BeginInvoke(New Action(AddressOf Application.ExitThread))
     End Sub
 
 End Class

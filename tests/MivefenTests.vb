@@ -116,8 +116,7 @@ Public Class MivefenTests
             Sub()
                 Dim program As Running = Start()
                 Dim form As Form1 = Main(program)
-                program.ClickLater(Function() form.Button1)
-                Dim settingsForm As Form3 = CType(program.Shown(GetType(Form3)), Form3)
+                Dim settingsForm As Form3 = CType(program.Open(Function() form.Button1, GetType(Form3)), Form3)
                 Assert.Equal({"水温,转速,车速,剩余油量", "12", "10", "10", "400", "60"},
                              program.Ui(Function() {settingsForm.Label5.Text, settingsForm.txtFontSize.Text, settingsForm.txtFormTop.Text,
                                                     settingsForm.txtFormLeft.Text, settingsForm.txtRunFormWidth.Text, settingsForm.txtRunFormHeight.Text}))
@@ -148,8 +147,7 @@ Public Class MivefenTests
             Sub()
                 Dim program As Running = Start()
                 Dim form As Form1 = Main(program)
-                program.ClickLater(Function() form.Button1)
-                Dim settingsForm As Form3 = CType(program.Shown(GetType(Form3)), Form3)
+                Dim settingsForm As Form3 = CType(program.Open(Function() form.Button1, GetType(Form3)), Form3)
                 For Each refusal As String() In {({"txtFontSize", "81", "字号大小超出范围"}), ({"txtFormTop", "0", "上边距超出范围"}), ({"txtFormLeft", "501", "左边距超出范围"})}
                     Dim saved As String = program.Ui(Function() settingsForm.Controls(refusal(0)).Text)
                     program.Ui(Sub() settingsForm.Controls(refusal(0)).Text = refusal(1))
@@ -164,8 +162,7 @@ Public Class MivefenTests
                                    box.Checked = False
                                Next
                            End Sub)
-                program.ClickLater(Function() form.Button1)
-                settingsForm = CType(program.Shown(GetType(Form3)), Form3)
+                settingsForm = CType(program.Open(Function() form.Button1, GetType(Form3)), Form3)
                 program.ClickLater(Function() settingsForm.Button1)
                 Assert.Equal("请至少选择一项行车参数", program.Message())
                 Assert.Contains("FontSize:12", File.ReadAllLines(Settings()))
@@ -195,22 +192,32 @@ Public Class MivefenTests
 
                     program.Ui(Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(run.Label1, {EventArgs.Empty}))
                     Assert.True(program.Ui(Function() form.Visible AndAlso Not run.Visible))
+
+                    File.WriteAllText(Settings(), File.ReadAllText(Settings()).Replace("SingleOrMultiLine:0", "SingleOrMultiLine:1"))
+                    program.Ui(Sub() form.Button2.PerformClick())
+                    Assert.Equal("水温:90 " & vbNewLine & "转速:2000 " & vbNewLine, program.Ui(Function() run.Label1.Text))
                 End Using
             End Sub))
         WaitFor(Function() File.Exists(MapProgram & ".started"), "the map program")
     End Sub
+
+    ''' <summary>
+    ''' Enters the remaining fuel in Form5, opened by 剩余油量, and returns what the message box says.
+    ''' </summary>
+    Private Shared Function EnterRemainingFuel(ByVal program As Running, ByVal value As String) As String
+        Dim fuel As Form5 = CType(program.Open(Function() Main(program).Button4, GetType(Form5)), Form5)
+        program.Ui(Sub() fuel.TextBox1.Text = value)
+        program.ClickLater(Function() fuel.Button1)
+        Return program.Message()
+    End Function
 
     <Fact>
     Public Sub RemainingFuelIsSavedAndShown()
         Fresh(Sub()
                   Dim program As Running = Start()
                   Dim form As Form1 = Main(program)
-                  program.ClickLater(Function() form.Button4)
-                  Dim fuel As Form5 = CType(program.Shown(GetType(Form5)), Form5)
-                  program.Ui(Sub() fuel.TextBox1.Text = "35.5")
-                  program.ClickLater(Function() fuel.Button1)
-                  Assert.Equal("保存剩余油量成功", program.Message())
-                  Assert.Equal("35.5", program.Ui(Function() form.TextBox13.Text))
+                  Assert.Equal("保存剩余油量成功", EnterRemainingFuel(program, "35.5"))
+                  WaitFor(Function() program.Ui(Function() form.TextBox13.Text = "35.5"), "the remaining fuel")
                   Assert.Equal("35.5", Registered("RemFuel"))
               End Sub)
     End Sub
@@ -220,11 +227,7 @@ Public Class MivefenTests
         Fresh(Sub()
                   Dim program As Running = Start()
                   Dim form As Form1 = Main(program)
-                  program.ClickLater(Function() form.Button4)
-                  Dim fuel As Form5 = CType(program.Shown(GetType(Form5)), Form5)
-                  program.Ui(Sub() fuel.TextBox1.Text = "half")
-                  program.ClickLater(Function() fuel.Button1)
-                  Assert.Equal("请输入正确的剩余油量", program.Message())
+                  Assert.Equal("请输入正确的剩余油量", EnterRemainingFuel(program, "half"))
                   Assert.Equal("", program.Ui(Function() form.TextBox13.Text))
               End Sub)
     End Sub
@@ -234,8 +237,7 @@ Public Class MivefenTests
         Fresh(Sub()
                   Dim program As Running = Start()
                   Dim form As Form1 = Main(program)
-                  program.ClickLater(Function() form.Button5)
-                  Dim registration As Form4 = CType(program.Shown(GetType(Form4)), Form4)
+                  Dim registration As Form4 = CType(program.Open(Function() form.Button5, GetType(Form4)), Form4)
                   Assert.Matches("^[0-9a-f-]{10}$", program.Ui(Function() registration.Label2.Text))
                   program.Ui(Sub() registration.Button2.PerformClick())
                   WaitFor(Function() program.Ui(Function() Not registration.Visible), "Form4 to close")
@@ -247,8 +249,7 @@ Public Class MivefenTests
         Fresh(Sub()
                   Dim program As Running = Start()
                   Dim form As Form1 = Main(program)
-                  program.ClickLater(Function() form.Button5)
-                  Dim registration As Form4 = CType(program.Shown(GetType(Form4)), Form4)
+                  Dim registration As Form4 = CType(program.Open(Function() form.Button5, GetType(Form4)), Form4)
                   For Each refusal As String() In {({"", "请输入产品注册码"}), ({"12345", "产品注册码长度有误，请重新输入"}), ({"ghijklmnop", "产品注册码有误，请重新输入"})}
                       program.Ui(Sub() registration.txtRegCode.Text = refusal(0))
                       program.ClickLater(Function() registration.Button1)
