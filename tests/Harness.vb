@@ -107,6 +107,7 @@ Friend Class Running
 
     Public ReadOnly Main As Form
     Private ReadOnly messageLoop As Thread
+    Private ReadOnly dialogReturned As New ManualResetEvent(True)
     Private Shared ReadOnly started As New List(Of Running)
 
     ''' <summary>
@@ -145,10 +146,20 @@ Friend Class Running
     End Sub
 
     ''' <summary>
-    ''' Clicks a button that opens a modal window, and waits for the window of this type.
+    ''' Clicks a button that opens a modal window, and waits for the window of this type. The click
+    ''' waits until the window that the last one opened has closed and its ShowDialog has returned:
+    ''' before that, a window closes but the program is still inside its dialog loop.
     ''' </summary>
     Public Function Open(ByVal button As Func(Of Button), ByVal type As Type) As Form
-        ClickLater(button)
+        WaitFor(Function() dialogReturned.WaitOne(0), "the last dialog to return")
+        dialogReturned.Reset()
+        Main.BeginInvoke(New Action(Sub()
+                                        Try
+                                            button().PerformClick()
+                                        Finally
+                                            dialogReturned.Set()
+                                        End Try
+                                    End Sub))
         Return Shown(type)
     End Function
 
@@ -172,26 +183,22 @@ Friend Class Running
     End Function
 
     ''' <summary>
-    ''' Ends the message loops of the programs started in this domain, with any dialog still open. A
-    ''' quit that lands in a dialog's own loop as it closes is lost there, so it is asked again.
+    ''' Ends the message loops of the programs started in this domain, closing first any dialog still
+    ''' open and waiting for its ShowDialog to return.
     ''' </summary>
     Public Shared Sub QuitAll()
         For Each program As Running In started.Where(Function(p) p.Main IsNot Nothing AndAlso Not p.Main.IsDisposed)
-            For attempt As Integer = 1 To 25
-                Try
-                    program.Main.BeginInvoke(New Action(AddressOf program.Quit))
-                Catch ended As InvalidOperationException
-                End Try
-                If program.messageLoop.Join(200) Then Exit For
-            Next
+            program.Main.BeginInvoke(New Action(AddressOf program.CloseDialogs))
+            program.dialogReturned.WaitOne(5000)
+            If Not program.Main.IsDisposed Then program.Main.BeginInvoke(New Action(AddressOf Application.ExitThread))
+            program.messageLoop.Join(5000)
         Next
     End Sub
 
-    Private Sub Quit()
+    Private Sub CloseDialogs()
         For Each dialog As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.Visible AndAlso f IsNot Main).ToArray()
             dialog.Close()
         Next
-        If Not Main.IsDisposed Then Main.BeginInvoke(New Action(AddressOf Application.ExitThread))
     End Sub
 
 End Class

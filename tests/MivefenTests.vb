@@ -233,14 +233,19 @@ Public Class MivefenTests
     End Sub
 
     <Fact>
-    Public Sub RegistrationShowsASerialNumber()
+    Public Sub RegistrationShowsANewSerialNumberEachTime()
         Fresh(Sub()
                   Dim program As Running = Start()
                   Dim form As Form1 = Main(program)
-                  Dim registration As Form4 = CType(program.Open(Function() form.Button5, GetType(Form4)), Form4)
-                  Assert.Matches("^[0-9a-f-]{10}$", program.Ui(Function() registration.Label2.Text))
-                  program.Ui(Sub() registration.Button2.PerformClick())
-                  WaitFor(Function() program.Ui(Function() Not registration.Visible), "Form4 to close")
+                  Dim serials As New List(Of String)
+                  For opening As Integer = 1 To 2
+                      Dim registration As Form4 = CType(program.Open(Function() form.Button5, GetType(Form4)), Form4)
+                      serials.Add(program.Ui(Function() registration.Label2.Text))
+                      program.Ui(Sub() registration.Button2.PerformClick())
+                      WaitFor(Function() program.Ui(Function() Not registration.Visible), "Form4 to close")
+                  Next
+                  Assert.All(serials, Sub(serial) Assert.Matches("^[0-9a-f-]{10}$", serial))
+                  Assert.NotEqual(serials(0), serials(1))
               End Sub)
     End Sub
 
