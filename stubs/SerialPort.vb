@@ -27,7 +27,6 @@ Namespace Global.System.IO.Ports
         Private ReadOnly received As New Collections.Generic.Queue(Of Byte)
         Private ReadOnly gate As New Object
         Private stream As Mono.Unix.UnixStream
-        Private reader As Threading.Thread
         Private Shared ReadOnly charsArrived As SerialDataReceivedEventArgs = CType(Activator.CreateInstance(GetType(SerialDataReceivedEventArgs),
             Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic, Nothing, New Object() {SerialData.Chars}, Nothing), SerialDataReceivedEventArgs)
 
@@ -60,7 +59,7 @@ Namespace Global.System.IO.Ports
                 Mono.Unix.Native.OpenFlags.O_NOCTTY Or Mono.Unix.Native.OpenFlags.O_NONBLOCK)
             If fd < 0 Then Mono.Unix.UnixMarshal.ThrowExceptionForLastError()
             stream = New Mono.Unix.UnixStream(fd, True)
-            reader = New Threading.Thread(AddressOf ReadLoop) With {.IsBackground = True}
+            Dim reader As New Threading.Thread(AddressOf ReadLoop) With {.IsBackground = True}
             reader.Start(stream)
         End Sub
 

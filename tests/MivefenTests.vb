@@ -44,7 +44,7 @@ Public Class MivefenTests
     End Function
 
     <Fact>
-    Public Sub LoadsUnregisteredWithTheSavedSelection()
+    Public Sub LoadsTheSavedSelectionWithNoErrorBox()
         Fresh(Sub()
                   Dim program As Running = Start()
                   Dim form As Form1 = Main(program)
