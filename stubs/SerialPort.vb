@@ -3,8 +3,11 @@
 ' pseudo-terminal (it sets DTR and RTS), so neither program could find the trip computer there.
 ' This class keeps the members that the programs call, with the framework's defaults. Open opens
 ' the device node and starts a reader thread that waits for bytes with a short poll, keeps them in
-' order and raises DataReceived from that thread. The line settings are kept but not applied: the
-' device that this stands in for is a pseudo-terminal (stubs/trip-computer), which has no line speed.
+' order and raises DataReceived from that thread while the port is open, holding the lock that Close
+' takes, as the framework's port does: Close waits for a DataReceived handler that is running. As
+' there, BytesToRead and Read throw once the port is closed. The line settings are kept but not
+' applied: the device that this stands in for is a pseudo-terminal (stubs/trip-computer), which has
+' no line speed.
 Namespace Global.System.IO.Ports
 
     Public Class SerialPort
@@ -47,6 +50,7 @@ Namespace Global.System.IO.Ports
 
         Public ReadOnly Property BytesToRead As Integer
             Get
+                If Not IsOpen Then Throw New InvalidOperationException("The port is closed.")
                 SyncLock received
                     Return received.Count
                 End SyncLock
@@ -80,6 +84,7 @@ Namespace Global.System.IO.Ports
         ''' Takes up to count received bytes, oldest first, and returns how many it took.
         ''' </summary>
         Public Function Read(ByVal buffer() As Byte, ByVal offset As Integer, ByVal count As Integer) As Integer
+            If Not IsOpen Then Throw New InvalidOperationException("The port is closed.")
             SyncLock received
                 Dim n As Integer = Math.Min(count, received.Count)
                 For k As Integer = 0 To n - 1
@@ -103,15 +108,16 @@ Namespace Global.System.IO.Ports
                         Catch ex As Mono.Unix.UnixIOException
                         End Try
                     End If
+                    If n > 0 Then
+                        SyncLock received
+                            For k As Integer = 0 To n - 1
+                                received.Enqueue(chunk(k))
+                            Next
+                        End SyncLock
+                        RaiseEvent DataReceived(Me, charsArrived)
+                    End If
                 End SyncLock
-                If n > 0 Then
-                    SyncLock received
-                        For k As Integer = 0 To n - 1
-                            received.Enqueue(chunk(k))
-                        Next
-                    End SyncLock
-                    RaiseEvent DataReceived(Me, charsArrived)
-                ElseIf fds(0).revents <> 0 Then
+                If n = 0 AndAlso fds(0).revents <> 0 Then
                     ' The other end has hung up: wait as a poll would, rather than spin.
                     Threading.Thread.Sleep(100)
                 End If

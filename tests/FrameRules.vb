@@ -92,6 +92,31 @@ Friend Module FrameRules
     End Sub
 
     ''' <summary>
+    ''' The trip computer is unplugged while its bytes wait to be read, and the scan tick closes the
+    ''' port: neither hangs, no error is raised, not even on the ticks over the empty port list that
+    ''' follow, and the scan finds the trip computer when it is plugged in again.
+    ''' </summary>
+    Friend Sub CheckUnplugging(ByVal start As ThreadStart, ByVal display As Func(Of Form), ByVal port As Func(Of Object), ByVal tick As Action)
+        Dim program As Running
+        Dim errors As New List(Of Exception)
+        Using line As New Line()
+            program = New Running(start)
+            program.Ui(Sub() AddHandler Application.ThreadException, Sub(sender, e) errors.Add(e.Exception))
+            program.Ui(Sub()
+                           line.Send("00 11 22")
+                           WaitFor(Function() port().BytesToRead > 0, "the bytes")
+                           line.Dispose()
+                           tick()
+                       End Sub)
+        End Using
+        Thread.Sleep(2500)
+        Assert.Empty(errors)
+        Using line As New Line()
+            Find(program, display, line, 1000)
+        End Using
+    End Sub
+
+    ''' <summary>
     ''' Sends a frame and waits until it is shown: each frame carries revolutions of its own.
     ''' </summary>
     Private Sub Show(ByVal program As Running, ByVal display As Func(Of Form), ByVal line As Line, ByVal rpm As Integer, ByVal payload As String)

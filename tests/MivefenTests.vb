@@ -80,6 +80,11 @@ Public Class MivefenTests
     End Sub
 
     <Fact>
+    Public Sub UnpluggingWhileBytesWaitNeitherHangsNorRaises()
+        Fresh(Sub() CheckUnplugging(AddressOf Form1.Main, Function() mivefen.My.MyProject.Forms.Form1, Function() DataReceive.COM1, AddressOf DataReceive.Form1_Timer1_Tick))
+    End Sub
+
+    <Fact>
     Public Sub LowersTheRemainingFuelByWhatTheTotalRises()
         Fresh(Sub()
                   Using line As New Line()
@@ -148,7 +153,7 @@ Public Class MivefenTests
                 Dim program As Running = Start()
                 Dim form As Form1 = Main(program)
                 Dim settingsForm As Form3 = CType(program.Open(Function() form.Button1, GetType(Form3)), Form3)
-                For Each refusal As String() In {({"txtFontSize", "81", "字号大小超出范围"}), ({"txtFormTop", "0", "上边距超出范围"}), ({"txtFormLeft", "501", "左边距超出范围"})}
+                For Each refusal As String() In {({"txtFontSize", "81", "字号大小超出范围"}), ({"txtFontSize", "", "字号大小超出范围"}), ({"txtFormTop", "0", "上边距超出范围"}), ({"txtFormLeft", "501", "左边距超出范围"})}
                     Dim saved As String = program.Ui(Function() settingsForm.Controls(refusal(0)).Text)
                     program.Ui(Sub() settingsForm.Controls(refusal(0)).Text = refusal(1))
                     program.ClickLater(Function() settingsForm.Button1)

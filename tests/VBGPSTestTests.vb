@@ -56,4 +56,14 @@ Public Class VBGPSTestTests
         Fresh(Sub() CheckColours(AddressOf VBGPSTest.frmGPS.Main, AddressOf FrmCar))
     End Sub
 
+    <Fact>
+    Public Sub UnpluggingWhileBytesWaitNeitherHangsNorRaises()
+        Fresh(Sub()
+                  Dim gps As Func(Of Object) = Function() VBGPSTest.My.MyProject.Forms.frmGPS
+                  Dim own As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                  CheckUnplugging(AddressOf VBGPSTest.frmGPS.Main, AddressOf FrmCar, Function() GetType(VBGPSTest.frmGPS).GetProperty("COM1", own).GetValue(gps()),
+                                  Sub() GetType(VBGPSTest.frmGPS).GetMethod("Timer1_Tick", own).Invoke(gps(), {Nothing, EventArgs.Empty}))
+              End Sub)
+    End Sub
+
 End Class

@@ -166,8 +166,9 @@ Public Class frmGPS
 
     ' this routine handles data received interrupt
     Private Sub DataReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) Handles COM1.DataReceived
-        ' better use Invoke, as we directly change UI
-        txtReceived.Invoke(New myDelegate(AddressOf updateTextBox))
+        ' better use BeginInvoke, as we directly change UI and Close waits for this handler: Invoke
+        ' would wait in turn for the UI thread that is in Close
+        txtReceived.BeginInvoke(New myDelegate(AddressOf updateTextBox))
     End Sub
 
     ''' <summary>
@@ -207,8 +208,8 @@ Public Class frmGPS
         End If
     End Function
     ''' <summary>
-    ''' Runs on the UI thread through Invoke, as does Timer1_Tick. The parser state and the controls
-    ''' are therefore never touched by two threads at once.
+    ''' Runs on the UI thread through BeginInvoke, as does Timer1_Tick. The parser state and the
+    ''' controls are therefore never touched by two threads at once.
     ''' </summary>
     Public Sub updateTextBox()
         Dim byteread(999) As Byte
@@ -221,8 +222,8 @@ Public Class frmGPS
         Dim n As Integer
 
         ' Bytes that arrive while a batch is being parsed are read on the next pass, in this same
-        ' call.
-        Do Until COM1.BytesToRead = 0
+        ' call. A call queued before the port was closed reads nothing.
+        Do Until Not COM1.IsOpen OrElse COM1.BytesToRead = 0
 
             ' byteread holds 1000 bytes, so one Read never asks for more than that.
             If COM1.BytesToRead > 1000 Then
@@ -534,7 +535,7 @@ Public Class frmGPS
                     ' Character codes are joined with no separator, so "AB" becomes "6566".
                     outText = outText & Convert.ToInt32(chatArray(i)).ToString
                 Next i
-                MessageBox.Show(Convert.ToInt32(chatArray(0)).ToString)
+                If chatArray.Length > 0 Then MessageBox.Show(Convert.ToInt32(chatArray(0)).ToString)
 
                 txtReceived.Text = outText
             End Using
@@ -670,12 +671,16 @@ Public Class frmGPS
 
         End Try
         ' following lines added to avoid exception for com1.open
-        If cboPort.SelectedIndex < cboPort.Items.Count - 1 Then
-            cboPort.SelectedIndex = cboPort.SelectedIndex + 1
-        Else
-            cboPort.SelectedIndex = 0
-        End If
-        COM1.PortName = cboPort.SelectedItem.ToString
+        Try
+            If cboPort.SelectedIndex < cboPort.Items.Count - 1 Then
+                cboPort.SelectedIndex = cboPort.SelectedIndex + 1
+            Else
+                cboPort.SelectedIndex = 0
+            End If
+            COM1.PortName = cboPort.SelectedItem.ToString
+        Catch ex As Exception
+
+        End Try
         COM1.BaudRate = CInt("1200")
         COM1.Parity = IO.Ports.Parity.None
         COM1.Encoding = System.Text.Encoding.Unicode

@@ -32,6 +32,11 @@ Module DataReceive
     Private framecounter As Integer = 0            'vb.net2003 中为0
 
     Private LastTotalRuel As String
+    ''' <summary>
+    ''' True while updateTextBox is in ChecknQuit. DataReceived queues updateTextBox without waiting,
+    ''' so a call can start inside the message box that ChecknQuit shows; that call returns at once.
+    ''' </summary>
+    Private IsCheckingQuit As Boolean
     Private FrmCar As Form1 = Form1
 
     ''' <summary>
@@ -74,13 +79,13 @@ Module DataReceive
     End Sub
 
     ''' <summary>
-    ''' Raised on a serial worker thread; Invoke runs the parser on the UI thread because it writes
-    ''' to the form's controls.
+    ''' Raised on a serial worker thread; BeginInvoke queues the parser on the UI thread because it
+    ''' writes to the form's controls. It does not wait for it: Close waits for this handler.
     ''' </summary>
     Private Sub DataReceived(ByVal sender As System.Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) Handles COM1.DataReceived
         'Put a delegate call in here, seems to be the common way of doing updates and the like in here
         'this is what actually updates the text box for us
-        FrmCar.txtReceived.Invoke(New myDelegate(AddressOf updateTextBox), New Object() {})
+        FrmCar.txtReceived.BeginInvoke(New myDelegate(AddressOf updateTextBox), New Object() {})
     End Sub
 
     ''' <summary>
@@ -109,7 +114,8 @@ Module DataReceive
         Dim DisplayData As String
         Dim i As Integer
         ReDim temp(27)
-        While COM1.BytesToRead()
+        If IsCheckingQuit Then Exit Sub
+        While COM1.IsOpen AndAlso COM1.BytesToRead()
             ' Reads are capped at 1000 bytes to fit Value.
             If COM1.BytesToRead() > 1000 Then
                 ReadI = COM1.Read(Value, 0, 1000)
@@ -365,7 +371,9 @@ Module DataReceive
             End If
 
         End While
+        IsCheckingQuit = True
         FrmCar.ChecknQuit()
+        IsCheckingQuit = False
     End Sub
 
     Private Function ConvertData(ByVal PortData As String, ByVal cs As Integer) As String
@@ -452,14 +460,17 @@ Module DataReceive
             If COM1.IsOpen Then COM1.Close()
         Catch ex As Exception
         End Try
-        ' Wraps from the last port back to the first.
-        If FrmCar.cboPort.SelectedIndex < FrmCar.cboPort.Items.Count - 1 Then
-            FrmCar.cboPort.SelectedIndex = FrmCar.cboPort.SelectedIndex + 1
-        Else
-            FrmCar.cboPort.SelectedIndex = 0
-        End If
+        ' Wraps from the last port back to the first. With no port in the list, none is chosen.
+        Try
+            If FrmCar.cboPort.SelectedIndex < FrmCar.cboPort.Items.Count - 1 Then
+                FrmCar.cboPort.SelectedIndex = FrmCar.cboPort.SelectedIndex + 1
+            Else
+                FrmCar.cboPort.SelectedIndex = 0
+            End If
 
-        COM1.PortName = FrmCar.cboPort.SelectedItem.ToString
+            COM1.PortName = FrmCar.cboPort.SelectedItem.ToString
+        Catch ex As Exception
+        End Try
         COM1.BaudRate = "1200"
         COM1.Parity = IO.Ports.Parity.None
         COM1.Encoding = System.Text.Encoding.Unicode

@@ -192,15 +192,15 @@ Public Class Form3
             MessageBox.Show("请至少选择一项行车参数")
             Return False
         End If
-        If Double.Parse(txtFontSize.Text) < 2 Or Double.Parse(txtFontSize.Text) > 80 Then
+        If Not IsNumeric(txtFontSize.Text) OrElse (Double.Parse(txtFontSize.Text) < 2 Or Double.Parse(txtFontSize.Text) > 80) Then
             MessageBox.Show("字号大小超出范围")
             Return False
         End If
-        If Double.Parse(txtFormTop.Text) < 1 Or Double.Parse(txtFormTop.Text) > 500 Then
+        If Not IsNumeric(txtFormTop.Text) OrElse (Double.Parse(txtFormTop.Text) < 1 Or Double.Parse(txtFormTop.Text) > 500) Then
             MessageBox.Show("上边距超出范围")
             Return False
         End If
-        If Double.Parse(txtFormLeft.Text) < 1 Or Double.Parse(txtFormLeft.Text) > 500 Then
+        If Not IsNumeric(txtFormLeft.Text) OrElse (Double.Parse(txtFormLeft.Text) < 1 Or Double.Parse(txtFormLeft.Text) > 500) Then
             MessageBox.Show("左边距超出范围")
             Return False
         End If

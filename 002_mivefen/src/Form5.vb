@@ -26,10 +26,11 @@ Public Class Form5
         aKey = mreg.OpenSubKey(Form1.strRegUrl, True)
 
         If aKey Is Nothing Then
-            mreg.CreateSubKey(Form1.strRegUrl)
+            mreg.CreateSubKey(Form1.strRegUrl).Close()
             aKey = mreg.OpenSubKey(Form1.strRegUrl, True)
         End If
         aKey.SetValue("RemFuel", TextBox1.Text)
+        aKey.Close()
 
         If Err.Number = 0 Then
             If Msg <> "" Then
