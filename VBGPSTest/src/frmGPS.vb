@@ -67,7 +67,7 @@ Public Class frmGPS
                 COM1.PortName = cboPort.SelectedItem.ToString
                 ' 1200 baud is the rate the scan always uses. It is also the first entry of
                 ' cboBand.
-                COM1.BaudRate = CInt("1200")
+                COM1.BaudRate = 1200
                 COM1.Parity = IO.Ports.Parity.None
                 ' The encoding only affects string reads. The parser uses Read into a byte array,
                 ' so bytes arrive unchanged.
@@ -588,19 +588,18 @@ Public Class frmGPS
     End Sub
 
     ''' <summary>
-    ''' PortData is a hex string of one or two bytes. The string scale is converted back to a number
-    ''' for the division.
+    ''' PortData is a hex string of one or two bytes.
     ''' </summary>
     Private Function ConvertData(ByVal PortData As String, ByVal cs As Integer) As String
-        ConvertData = Convert.ToInt32(PortData, 16) / cs.ToString
+        ConvertData = Convert.ToInt32(PortData, 16) / cs
     End Function
 
     Private Function ConvertData_Sign(ByVal PortData As String, ByVal cs As Integer) As String
-        ConvertData_Sign = Convert.ToInt32(PortData, 16) / cs.ToString
+        ConvertData_Sign = Convert.ToInt32(PortData, 16) / cs
         ' Values above &H7FFF are negative in two's complement. For example, "FF20" / 100 gives
         ' "-2.24".
         If Convert.ToInt32(PortData, 16) > &H7FFF Then
-            ConvertData_Sign = (65536 - Convert.ToInt32(PortData, 16)) / cs.ToString
+            ConvertData_Sign = (65536 - Convert.ToInt32(PortData, 16)) / cs
             ConvertData_Sign = "-" & ConvertData_Sign
         End If
     End Function
@@ -609,7 +608,7 @@ Public Class frmGPS
     ''' result is padded to two digits.
     ''' </summary>
     Private Function ConvertData_Time(ByVal PortData As String, ByVal cs As Integer) As String
-        ConvertData_Time = Convert.ToInt32(PortData, 16) Mod cs.ToString
+        ConvertData_Time = Convert.ToInt32(PortData, 16) Mod cs
         If ConvertData_Time.Length < 2 Then ConvertData_Time = "0" & ConvertData_Time
     End Function
     ''' <summary>
@@ -626,7 +625,7 @@ Public Class frmGPS
     ''' Mod &amp;H80 drops the alarm bit before the bits that select the display item are taken.
     ''' </summary>
     Private Function ConvertData_Display(ByVal PortDataHour As String, ByVal PortDataMinite As String) As String
-        ConvertData_Display = (Int((Convert.ToInt32(PortDataHour, 16) Mod &H80) / 32)) * 4 + Int(Convert.ToInt32(PortDataMinite, 16) / 64).ToString
+        ConvertData_Display = (Int((Convert.ToInt32(PortDataHour, 16) Mod &H80) / 32)) * 4 + Int(Convert.ToInt32(PortDataMinite, 16) / 64)
     End Function
     Private Function Hex1(ByVal PortData As Byte) As String
         Hex1 = Hex(PortData)
@@ -636,18 +635,18 @@ Public Class frmGPS
     ''' Byte-array counterpart of ConvertData. PortData is already hi * 256 + lo.
     ''' </summary>
     Private Function ConvertData_byte(ByVal PortData As Integer, ByVal cs As Integer) As String
-        ConvertData_byte = PortData / cs.ToString
+        ConvertData_byte = PortData / cs
     End Function
     Private Function ConvertData_Sign_byte(ByVal PortData As Integer, ByVal cs As Integer) As String
         If PortData > &H7FFF Then
-            ConvertData_Sign_byte = (65536 - PortData) / cs.ToString
+            ConvertData_Sign_byte = (65536 - PortData) / cs
             ConvertData_Sign_byte = "-" & ConvertData_Sign_byte
         Else
-            ConvertData_Sign_byte = PortData / cs.ToString
+            ConvertData_Sign_byte = PortData / cs
         End If
     End Function
     Private Function ConvertData_Time_byte(ByVal PortData As Integer, ByVal cs As Integer) As String
-        ConvertData_Time_byte = PortData Mod cs.ToString
+        ConvertData_Time_byte = PortData Mod cs
         If ConvertData_Time_byte.Length < 2 Then ConvertData_Time_byte = "0" & ConvertData_Time_byte
     End Function
 
@@ -656,7 +655,7 @@ Public Class frmGPS
     ''' last. Errors are ignored so the scan continues.
     ''' </summary>
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
-        Dim portindex As Object
+        Dim portindex As Integer
         Dim i As Integer
         Dim sPortName() As String
 
@@ -681,7 +680,7 @@ Public Class frmGPS
         Catch ex As Exception
 
         End Try
-        COM1.BaudRate = CInt("1200")
+        COM1.BaudRate = 1200
         COM1.Parity = IO.Ports.Parity.None
         COM1.Encoding = System.Text.Encoding.Unicode
         Try

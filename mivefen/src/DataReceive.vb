@@ -56,7 +56,7 @@ Module DataReceive
                 FrmCar.cboPort.SelectedIndex = 0
                 ''' Initialize COM1
                 COM1.PortName = FrmCar.cboPort.SelectedItem.ToString
-                COM1.BaudRate = "1200"
+                COM1.BaudRate = 1200
                 COM1.Parity = IO.Ports.Parity.None
                 ' Bytes are taken with Read, so this encoding does not affect frame parsing.
                 COM1.Encoding = System.Text.Encoding.Unicode
@@ -377,19 +377,19 @@ Module DataReceive
     End Sub
 
     Private Function ConvertData(ByVal PortData As String, ByVal cs As Integer) As String
-        ConvertData = Convert.ToInt32(PortData, 16) / cs.ToString
+        ConvertData = Convert.ToInt32(PortData, 16) / cs
     End Function
 
     Private Function ConvertData_Sign(ByVal PortData As String, ByVal cs As Integer) As String
-        ConvertData_Sign = Convert.ToInt32(PortData, 16) / cs.ToString
+        ConvertData_Sign = Convert.ToInt32(PortData, 16) / cs
         If Convert.ToInt32(PortData, 16) > 32767 Then
-            ConvertData_Sign = (65536 - Convert.ToInt32(PortData, 16)) / cs.ToString
+            ConvertData_Sign = (65536 - Convert.ToInt32(PortData, 16)) / cs
             ConvertData_Sign = "-" & ConvertData_Sign
         End If
     End Function
 
     Private Function ConvertData_Time(ByVal PortData As String, ByVal cs As Integer) As String
-        ConvertData_Time = Convert.ToInt32(PortData, 16) Mod cs.ToString
+        ConvertData_Time = Convert.ToInt32(PortData, 16) Mod cs
         If ConvertData_Time.Length < 2 Then
             ConvertData_Time = "0" & ConvertData_Time
         End If
@@ -408,7 +408,7 @@ Module DataReceive
     ''' 0-15. For example, C5 and 9E give (69 \ 32) * 4 + 158 \ 64 = 8 + 2 = "10".
     ''' </summary>
     Private Function ConvertData_Display(ByVal PortDataHour As String, ByVal PortDataMinite As String) As String
-        ConvertData_Display = Int((Convert.ToInt32(PortDataHour, 16) Mod 128) / 32) * 4 + Int(Convert.ToInt32(PortDataMinite, 16) / 64).ToString
+        ConvertData_Display = Int((Convert.ToInt32(PortDataHour, 16) Mod 128) / 32) * 4 + Int(Convert.ToInt32(PortDataMinite, 16) / 64)
     End Function
 
     Private Function Hex1(ByVal PortData As Byte) As String
@@ -422,7 +422,7 @@ Module DataReceive
     ''' Unsigned scaled value, e.g. 1234 with cs 1000 gives "1.234".
     ''' </summary>
     Private Function ConvertData_byte(ByVal PortData As Integer, ByVal cs As Integer) As String
-        ConvertData_byte = (PortData) / cs.ToString
+        ConvertData_byte = PortData / cs
     End Function
 
     ''' <summary>
@@ -430,10 +430,10 @@ Module DataReceive
     ''' </summary>
     Private Function ConvertData_Sign_byte(ByVal PortData As Integer, ByVal cs As Integer) As String
         If PortData > 32767 Then
-            ConvertData_Sign_byte = (65536 - PortData) / cs.ToString
+            ConvertData_Sign_byte = (65536 - PortData) / cs
             ConvertData_Sign_byte = "-" & ConvertData_Sign_byte
         Else
-            ConvertData_Sign_byte = (PortData) / cs.ToString
+            ConvertData_Sign_byte = PortData / cs
         End If
 
     End Function
@@ -443,7 +443,7 @@ Module DataReceive
     ''' gives "05".
     ''' </summary>
     Private Function ConvertData_Time_byte(ByVal PortData As Integer, ByVal cs As Integer) As String
-        ConvertData_Time_byte = (PortData) Mod cs.ToString
+        ConvertData_Time_byte = PortData Mod cs
         If ConvertData_Time_byte.Length < 2 Then
             ConvertData_Time_byte = "0" & ConvertData_Time_byte
         End If
@@ -471,7 +471,7 @@ Module DataReceive
             COM1.PortName = FrmCar.cboPort.SelectedItem.ToString
         Catch ex As Exception
         End Try
-        COM1.BaudRate = "1200"
+        COM1.BaudRate = 1200
         COM1.Parity = IO.Ports.Parity.None
         COM1.Encoding = System.Text.Encoding.Unicode
 
