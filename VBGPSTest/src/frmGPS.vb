@@ -215,10 +215,9 @@ Public Class frmGPS
         Dim byteread(999) As Byte
         Dim hexData(27) As String
         Dim myString As String
-        Dim s As String
         Dim r As Integer
         Dim buf As String
-        Dim ss As String
+        Dim displayItem As String
         Dim n As Integer
 
         ' Bytes that arrive while a batch is being parsed are read on the next pass, in this same
@@ -325,10 +324,9 @@ Public Class frmGPS
                             Loop
                             frameStep = 0
 
-                            s = txtData.Text
                             ' txtData ends with a space, so the split yields 28 hex tokens plus an
                             ' empty last one.
-                            hexData = s.Split(" ")
+                            hexData = txtData.Text.Split(" ")
 
                             frmCar.TextBox11.Text = Hex1(frameByte(2)) & Hex1(frameByte(3))           '故障码
 
@@ -375,16 +373,16 @@ Public Class frmGPS
 
                             ' Bits 5 and 6 of byte 23 times 4, plus bits 6 and 7 of byte 24, give
                             ' 0 to 15. For example, &HAA and &HC5 give 1*4 + 3 = 7.
-                            ss = ConvertData_Display(hexData(23), hexData(24))
+                            displayItem = ConvertData_Display(hexData(23), hexData(24))
                             ' Bit 7 of byte 23 is the coolant alarm. The alarm or item 15 paints
                             ' every field LightYellow. Only the alarm turns field 1 red.
-                            If frameByte(23) > &H7F Or ss = "15" Then
-                                If ss <> "15" Then
+                            If frameByte(23) > &H7F Or displayItem = "15" Then
+                                If displayItem <> "15" Then
                                     frmCar.TextBox1.ForeColor = Color.Red
                                     frmCar.Label1.ForeColor = Color.Red
-                                    If ss = "0" Then
+                                    If displayItem = "0" Then
                                         frmCar.TextBox1.BackColor = Color.LightGray
-                                    ElseIf ss = "10" Then
+                                    ElseIf displayItem = "10" Then
                                         frmCar.TextBox1.BackColor = Color.Pink
                                     Else
                                         frmCar.TextBox1.BackColor = Color.LightYellow
@@ -409,63 +407,63 @@ Public Class frmGPS
                                 frmCar.Label1.ForeColor = Color.Black
                                 ' Items 0 to 9 mark one field LightGray and items 10 to 14 mark
                                 ' one field Pink. Every other field is LightYellow.
-                                If ss = "0" Then
+                                If displayItem = "0" Then
                                     frmCar.TextBox1.BackColor = Color.LightGray
-                                ElseIf ss = "10" Then
+                                ElseIf displayItem = "10" Then
                                     frmCar.TextBox1.BackColor = Color.Pink
                                 Else
                                     frmCar.TextBox1.BackColor = Color.LightYellow
                                 End If
 
-                                If ss = "1" Then
+                                If displayItem = "1" Then
                                     frmCar.TextBox2.BackColor = Color.LightGray
                                 Else
                                     frmCar.TextBox2.BackColor = Color.LightYellow
                                 End If
-                                If ss = "2" Then
+                                If displayItem = "2" Then
                                     frmCar.TextBox3.BackColor = Color.LightGray
                                 Else
                                     frmCar.TextBox3.BackColor = Color.LightYellow
                                 End If
-                                If ss = "3" Then
+                                If displayItem = "3" Then
                                     frmCar.TextBox4.BackColor = Color.LightGray
-                                ElseIf ss = "11" Then
+                                ElseIf displayItem = "11" Then
                                     frmCar.TextBox4.BackColor = Color.Pink
                                 Else
                                     frmCar.TextBox4.BackColor = Color.LightYellow
                                 End If
-                                If ss = "4" Then
+                                If displayItem = "4" Then
                                     frmCar.TextBox5.BackColor = Color.LightGray
                                 Else
                                     frmCar.TextBox5.BackColor = Color.LightYellow
                                 End If
-                                If ss = "5" Then
+                                If displayItem = "5" Then
                                     frmCar.TextBox6.BackColor = Color.LightGray
                                 Else
                                     frmCar.TextBox6.BackColor = Color.LightYellow
                                 End If
-                                If ss = "6" Then
+                                If displayItem = "6" Then
                                     frmCar.TextBox7.BackColor = Color.LightGray
-                                ElseIf ss = "12" Then
+                                ElseIf displayItem = "12" Then
                                     frmCar.TextBox7.BackColor = Color.Pink
                                 Else
                                     frmCar.TextBox7.BackColor = Color.LightYellow
                                 End If
-                                If ss = "7" Then
+                                If displayItem = "7" Then
                                     frmCar.TextBox8.BackColor = Color.LightGray
-                                ElseIf ss = "13" Then
+                                ElseIf displayItem = "13" Then
                                     frmCar.TextBox8.BackColor = Color.Pink
                                 Else
                                     frmCar.TextBox8.BackColor = Color.LightYellow
                                 End If
-                                If ss = "8" Then
+                                If displayItem = "8" Then
                                     frmCar.TextBox9.BackColor = Color.LightGray
                                 Else
                                     frmCar.TextBox9.BackColor = Color.LightYellow
                                 End If
-                                If ss = "9" Then
+                                If displayItem = "9" Then
                                     frmCar.TextBox10.BackColor = Color.LightGray
-                                ElseIf ss = "14" Then
+                                ElseIf displayItem = "14" Then
                                     frmCar.TextBox10.BackColor = Color.Pink
                                 Else
                                     frmCar.TextBox10.BackColor = Color.LightYellow
@@ -520,7 +518,7 @@ Public Class frmGPS
         Dim [of] As OpenFileDialog = New OpenFileDialog
         Dim fileText As String
         Dim outText As String
-        Dim chatArray() As Char
+        Dim charArray() As Char
         Dim i As Int32
 
         [of].Filter = "Text files (*.txt)|*.txt|All files (*.*)|*.*"
@@ -529,13 +527,13 @@ Public Class frmGPS
             Using sr As System.IO.StreamReader = System.IO.File.OpenText([of].FileName)
                 fileText = sr.ReadToEnd
                 outText = ""
-                chatArray = fileText.ToCharArray
+                charArray = fileText.ToCharArray
 
                 For i = 0 To fileText.Length - 1
                     ' Character codes are joined with no separator, so "AB" becomes "6566".
-                    outText = outText & Convert.ToInt32(chatArray(i)).ToString
+                    outText = outText & Convert.ToInt32(charArray(i)).ToString
                 Next i
-                If chatArray.Length > 0 Then MessageBox.Show(Convert.ToInt32(chatArray(0)).ToString)
+                If charArray.Length > 0 Then MessageBox.Show(Convert.ToInt32(charArray(0)).ToString)
 
                 txtReceived.Text = outText
             End Using
@@ -559,12 +557,10 @@ Public Class frmGPS
     ''' </summary>
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Dim dataRead(27) As String
-        Dim s As String
         Dim s1 As String
 
 
-        s = txtData.Text
-        dataRead = s.Split(" ")
+        dataRead = txtData.Text.Split(" ")
 
         s1 = "数据头:" & dataRead(0) & dataRead(1) & ControlChars.Lf & ControlChars.Cr
         s1 = s1 & "故障码:" & dataRead(2) & dataRead(3) & ControlChars.Lf & ControlChars.Cr
@@ -624,8 +620,8 @@ Public Class frmGPS
     ''' <summary>
     ''' Mod &amp;H80 drops the alarm bit before the bits that select the display item are taken.
     ''' </summary>
-    Private Function ConvertData_Display(ByVal PortDataHour As String, ByVal PortDataMinite As String) As String
-        ConvertData_Display = (Int((Convert.ToInt32(PortDataHour, 16) Mod &H80) / 32)) * 4 + Int(Convert.ToInt32(PortDataMinite, 16) / 64)
+    Private Function ConvertData_Display(ByVal PortDataHour As String, ByVal PortDataMinute As String) As String
+        ConvertData_Display = (Int((Convert.ToInt32(PortDataHour, 16) Mod &H80) / 32)) * 4 + Int(Convert.ToInt32(PortDataMinute, 16) / 64)
     End Function
     Private Function Hex1(ByVal PortData As Byte) As String
         Hex1 = Hex(PortData)

@@ -109,7 +109,7 @@ Module DataReceive
         Dim ReadI As Integer
         Dim hexstr As String
         Dim hexstr1 As String
-        Dim Pathhole As String
+        Dim DisplayItem As String
         Dim temp() As String
         Dim DisplayData As String
         Dim i As Integer
@@ -217,10 +217,9 @@ Module DataReceive
                                 frameStep = frameStep + 1
                             Loop While frameStep <= 27
                             frameStep = 0
-                            Pathhole = hexstr1
                             ' temp(k) holds the two-digit hex string of frameByte(k); temp(23) and
                             ' temp(24) are used below.
-                            temp = Pathhole.Split(New [Char]() {" "c})
+                            temp = hexstr1.Split(New [Char]() {" "c})
                             ' Bytes are shown as their hex digits, not converted to decimal, e.g.
                             ' 12 34 gives "1234".
                             FrmCar.TextBox11.Text = Hex1(frameByte(2)) & Hex1(frameByte(3))       'Year
@@ -262,7 +261,7 @@ Module DataReceive
                             ' index.
                             FrmCar.TextBox10.Text = ConvertData_Time_byte(frameByte(23), 32) & ":" & ConvertData_Time_byte(frameByte(24), 64)
                             ' Depends on temp being built from this frame.
-                            Pathhole = ConvertData_Display(temp(23), temp(24))
+                            DisplayItem = ConvertData_Display(temp(23), temp(24))
                             ' Must run after TextBox8, TextBox9 and TextBox13 hold this frame's
                             ' values, because ShowRuel reads them.
                             ShowRuel()
@@ -270,13 +269,13 @@ Module DataReceive
                             ' Bit 7 of byte 23, or display index 15, makes every field
                             ' LightYellow. TextBox1 still shows its gray or pink marker unless the
                             ' index is 15.
-                            If frameByte(23) > 127 Or Pathhole = "15" Then
-                                If Pathhole <> "15" Then
+                            If frameByte(23) > 127 Or DisplayItem = "15" Then
+                                If DisplayItem <> "15" Then
                                     FrmCar.TextBox1.ForeColor = Color.Red
                                     FrmCar.Label1.ForeColor = Color.Red
-                                    If Pathhole = "0" Then
+                                    If DisplayItem = "0" Then
                                         FrmCar.TextBox1.BackColor = Color.LightGray
-                                    ElseIf Pathhole = "10" Then
+                                    ElseIf DisplayItem = "10" Then
                                         FrmCar.TextBox1.BackColor = Color.Pink
                                     Else
                                         FrmCar.TextBox1.BackColor = Color.LightYellow
@@ -301,62 +300,62 @@ Module DataReceive
                                 ' field Pink; every other field stays LightYellow.
                                 FrmCar.TextBox1.ForeColor = Color.Black
                                 FrmCar.Label1.ForeColor = Color.Black
-                                If Pathhole = "0" Then
+                                If DisplayItem = "0" Then
                                     FrmCar.TextBox1.BackColor = Color.LightGray
-                                ElseIf Pathhole = "10" Then
+                                ElseIf DisplayItem = "10" Then
                                     FrmCar.TextBox1.BackColor = Color.Pink
                                 Else
                                     FrmCar.TextBox1.BackColor = Color.LightYellow
                                 End If
-                                If Pathhole = "1" Then
+                                If DisplayItem = "1" Then
                                     FrmCar.TextBox2.BackColor = Color.LightGray
                                 Else
                                     FrmCar.TextBox2.BackColor = Color.LightYellow
                                 End If
-                                If Pathhole = "2" Then
+                                If DisplayItem = "2" Then
                                     FrmCar.TextBox3.BackColor = Color.LightGray
                                 Else
                                     FrmCar.TextBox3.BackColor = Color.LightYellow
                                 End If
-                                If Pathhole = "3" Then
+                                If DisplayItem = "3" Then
                                     FrmCar.TextBox4.BackColor = Color.LightGray
-                                ElseIf Pathhole = "11" Then
+                                ElseIf DisplayItem = "11" Then
                                     FrmCar.TextBox4.BackColor = Color.Pink
                                 Else
                                     FrmCar.TextBox4.BackColor = Color.LightYellow
                                 End If
-                                If Pathhole = "4" Then
+                                If DisplayItem = "4" Then
                                     FrmCar.TextBox5.BackColor = Color.LightGray
                                 Else
                                     FrmCar.TextBox5.BackColor = Color.LightYellow
                                 End If
-                                If Pathhole = "5" Then
+                                If DisplayItem = "5" Then
                                     FrmCar.TextBox6.BackColor = Color.LightGray
                                 Else
                                     FrmCar.TextBox6.BackColor = Color.LightYellow
                                 End If
-                                If Pathhole = "6" Then
+                                If DisplayItem = "6" Then
                                     FrmCar.TextBox7.BackColor = Color.LightGray
-                                ElseIf Pathhole = "12" Then
+                                ElseIf DisplayItem = "12" Then
                                     FrmCar.TextBox7.BackColor = Color.Pink
                                 Else
                                     FrmCar.TextBox7.BackColor = Color.LightYellow
                                 End If
-                                If Pathhole = "7" Then
+                                If DisplayItem = "7" Then
                                     FrmCar.TextBox8.BackColor = Color.LightGray
-                                ElseIf Pathhole = "13" Then
+                                ElseIf DisplayItem = "13" Then
                                     FrmCar.TextBox8.BackColor = Color.Pink
                                 Else
                                     FrmCar.TextBox8.BackColor = Color.LightYellow
                                 End If
-                                If Pathhole = "8" Then
+                                If DisplayItem = "8" Then
                                     FrmCar.TextBox9.BackColor = Color.LightGray
                                 Else
                                     FrmCar.TextBox9.BackColor = Color.LightYellow
                                 End If
-                                If Pathhole = "9" Then
+                                If DisplayItem = "9" Then
                                     FrmCar.TextBox10.BackColor = Color.LightGray
-                                ElseIf Pathhole = "14" Then
+                                ElseIf DisplayItem = "14" Then
                                     FrmCar.TextBox10.BackColor = Color.Pink
                                 Else
                                     FrmCar.TextBox10.BackColor = Color.LightYellow
@@ -407,8 +406,8 @@ Module DataReceive
     ''' Builds an index from bits 5-6 of the hour byte and bits 6-7 of the minute byte, ranging
     ''' 0-15. For example, C5 and 9E give (69 \ 32) * 4 + 158 \ 64 = 8 + 2 = "10".
     ''' </summary>
-    Private Function ConvertData_Display(ByVal PortDataHour As String, ByVal PortDataMinite As String) As String
-        ConvertData_Display = Int((Convert.ToInt32(PortDataHour, 16) Mod 128) / 32) * 4 + Int(Convert.ToInt32(PortDataMinite, 16) / 64)
+    Private Function ConvertData_Display(ByVal PortDataHour As String, ByVal PortDataMinute As String) As String
+        ConvertData_Display = Int((Convert.ToInt32(PortDataHour, 16) Mod 128) / 32) * 4 + Int(Convert.ToInt32(PortDataMinute, 16) / 64)
     End Function
 
     Private Function Hex1(ByVal PortData As Byte) As String
