@@ -539,7 +539,7 @@ Module DataReceive
                 ' division by zero.
                 FrmCar.TextBox14.Text = Format(Convert.ToDouble(FrmCar.TextBox13.Text) / Convert.ToDouble(FrmCar.TextBox9.Text) * 100, "0.00")
             End If
-            If Convert.ToDouble(FrmCar.TextBox14.Text) < 50 Then
+            If Convert.ToDouble(FrmCar.TextBox14.Text) < Form1.AlarmMile Then
                 FrmCar.TextBox14.BackColor = Color.Red
             End If
             LastTotalRuel = FrmCar.TextBox8.Text
