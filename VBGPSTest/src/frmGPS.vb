@@ -33,7 +33,7 @@ Public Class frmGPS
     ''' The form stays hidden while the debug controls are hidden and the first port is opened. Show
     ''' runs even when setup fails, because each error is caught.
     ''' </summary>
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmGPS_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim i As Integer
         Dim sPortName() As String
 

@@ -265,7 +265,7 @@ Module DataReceive
                             ' Must run after TextBox8, TextBox9 and TextBox13 hold this frame's
                             ' values, because ShowRuel reads them.
                             ShowRuel()
-                            Form2.ShowRunDate()
+                            Form2.ShowRunData()
                             ' Bit 7 of byte 23, or display index 15, makes every field
                             ' LightYellow. TextBox1 still shows its gray or pink marker unless the
                             ' index is 15.

@@ -192,7 +192,7 @@ Public Class Form1
         DataReceive.Form1_Timer1_Tick()
 
         If Form2.Visible Then
-            Form2.ShowRunDate()
+            Form2.ShowRunData()
         End If
 
     End Sub

@@ -23,7 +23,7 @@ Private Shared Function FindWindow(ByVal lpClassName As String, ByVal lpWindowNa
         '显示任务栏
         r = ShowWindow(HPDA, 1)
     End Sub
-    Sub ShowRunDate()
+    Sub ShowRunData()
         Dim TmpSingleOrMultiLine As String = ""
         Label1.Text = ""
         If Form1.SingleOrMultiLine = "1" Then
@@ -87,7 +87,7 @@ Private Shared Function FindWindow(ByVal lpClassName As String, ByVal lpWindowNa
         Label1.Location = New Point(1, 1)
         Label1.Font = New Drawing.Font("宋体", Form1.FontSize, FontStyle.Regular)
         Label1.Text = ""
-        ShowRunDate()
+        ShowRunData()
         ' The label is 70 pixels wider than the configured width, so a RunFormWidth of 300 gives
         ' 370.
         Label1.Width = Form1.RunFormWidth + 70

@@ -110,7 +110,7 @@ Public Class Form3
 
     Private Sub ShowPara()
         Dim mypath As String
-        Dim fsw As StreamReader
+        Dim fsr As StreamReader
         Dim strPara As String
         Dim str As String
         mypath = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly.Location)
@@ -119,8 +119,8 @@ Public Class Form3
         ' With Resume Next, any failure, including a missing file, skips statement by statement;
         ' Err keeps the latest error, which is shown once after the loop.
         On Error Resume Next
-        fsw = File.OpenText(strPara)
-        str = fsw.ReadLine()
+        fsr = File.OpenText(strPara)
+        str = fsr.ReadLine()
         While Not (str Is Nothing)
             ' Keys are matched anywhere in the line, not only at its start. A later line with the
             ' same key overwrites the earlier value.
@@ -154,9 +154,9 @@ Public Class Form3
                     rdSingleLine.Checked = True
                 End If
             End If
-            str = fsw.ReadLine()
+            str = fsr.ReadLine()
         End While
-        fsw.Close()
+        fsr.Close()
         If Err.Number <> 0 Then
             MessageBox.Show(Err.Description)
         End If
